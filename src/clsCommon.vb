@@ -7,7 +7,7 @@ Public Class clsCommon
     ''' These are Win32 entry points in coredll.dll, used by psAppExit to restore the task bar.
     ''' </summary>
     <System.Runtime.InteropServices.DllImport("coredll.dll", EntryPoint:="FindWindow", ExactSpelling:=True, CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function FindWindow(<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef className As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef windowName As String) As Integer
+    Public Shared Function FindWindow(<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef className As String, ByVal windowName As String) As Integer
     End Function
 
     <System.Runtime.InteropServices.DllImport("coredll.dll", EntryPoint:="ShowWindow", ExactSpelling:=True, CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
@@ -56,9 +56,9 @@ Public Class clsCommon
     End Sub
 
     Public Sub psSetErrorLog(ByVal strMessage As String, Optional ByVal eException As Exception = Nothing)
-        ' The log file sits next to the assembly, named after its CodeBase with ".log" appended.
+        ' The log file sits next to the assembly, named after its Location with ".log" appended.
         ' Only the stack trace of the exception is written, not its message.
-        Dim strLogFile As String = String.Format("{0}.log", System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        Dim strLogFile As String = String.Format("{0}.log", System.Reflection.Assembly.GetExecutingAssembly.Location)
 
         Dim sw As StreamWriter = New StreamWriter(strLogFile, True)
         Dim strNowLog As String = Now.ToString & " - " & strMessage

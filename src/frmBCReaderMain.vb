@@ -103,7 +103,7 @@ Public Class frmBCReaderMain
 
                 Case ACTION.SAVE_RESULT
 
-                    If IsNothing(g_clsDb) OrElse g_clsDb.pfGetCon() Then
+                    If IsNothing(g_clsDb) OrElse Not g_clsDb.pfGetCon() Then
                         g_clsDb = New clsDatabase
                     End If
 

@@ -12,11 +12,11 @@ Module mdlMain
     ''' Error strings used by clsCasioReader and clsDatabase are looked up through this resource
     ''' set.
     ''' </summary>
-    Public rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("RFIDHHReader.ResourceEN", GetType(clsCommon).Assembly)
+    Public rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("CASIOREADER.ResourceEN", GetType(clsCommon).Assembly)
     ''' <summary>
     ''' psSetConfig writes to this path, so it must match the file main reads.
     ''' </summary>
-    Public g_strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+    Public g_strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.Location)
     Public g_appSettings As System.Collections.Specialized.NameValueCollection = New System.Collections.Specialized.NameValueCollection
     Public g_clsCom As clsCommon = New clsCommon
     Public g_clsDb As clsDatabase
@@ -35,7 +35,7 @@ Module mdlMain
     Public Sub main()
         Dim doc As XmlDocument = New XmlDocument
         ' Open the Configuration File
-        Dim strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        Dim strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.Location)
         Try
             If File.Exists(strConfigFile) = False Then
                 Throw New Exception(rm.GetString("BCREADER_E_001")) ' Config file is missing!

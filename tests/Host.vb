@@ -7,12 +7,13 @@ Module Host
     ' Runs main; body runs once the screen is shown, then F4 ends the program. Message boxes are
     ' closed as they open.
     Public Sub RunMain(Optional ByVal body As Action = Nothing)
-        Dim failure As Exception = Nothing
+        Dim failure As Exception = If(body Is Nothing, Nothing, New Exception("The main screen never opened. " & If(File.Exists(LogFile), File.ReadAllText(LogFile), "")))
         Dim handler As EventHandler = Nothing
         handler = Sub()
                       If g_frmBCReader IsNot Nothing AndAlso g_frmBCReader.Visible Then
                           RemoveHandler Application.Idle, handler
                           Try
+                              failure = Nothing
                               If body IsNot Nothing Then body()
                           Catch ex As Exception
                               failure = ex
@@ -31,6 +32,8 @@ Module Host
         g_appSettings.Clear()
         g_frmBCReader = Nothing
         mdlMain.main()
+        ' A start that fails ends outside any message loop: its quit message must not end the next.
+        Application.DoEvents()
         RemoveHandler Application.Idle, handler
         closer.Dispose()
         If failure IsNot Nothing Then Throw failure
@@ -58,17 +61,22 @@ Module Host
             "INSERT INTO PROD_MONITOR (ID_NO, LOCATION_STATUS) VALUES ('A100', 'CUT'), ('B200', 'PACK');")
     End Sub
 
-    ' Runs strSql on casioreader.db and gives the first column of its first row.
-    Public Function Sql(ByVal strSql As String) As Object
+    ' Runs strSql on casioreader.db, with strID as :ID, and gives the first column of its first row.
+    Public Function Sql(ByVal strSql As String, Optional ByVal strID As String = "") As Object
         Using con As New SqliteConnection("Data Source=casioreader.db")
             con.Open()
-            Using reader As SqliteDataReader = New SqliteCommand(strSql, con).ExecuteReader()
+            Dim cmd As New SqliteCommand(strSql, con)
+            cmd.Parameters.AddWithValue("ID", strID)
+            Using reader As SqliteDataReader = cmd.ExecuteReader()
                 Return If(reader.Read(), reader(0), Nothing)
             End Using
         End Using
     End Function
 
-    Public Function LastLogLine() As String
-        Return File.ReadAllLines(g_strConfigFile.Replace(".config", ".log")).Last()
+    ' The item's LOCATION_STATUS|UPDATE_BY|whether both dates are set.
+    Public Function Row(ByVal strID As String) As String
+        Return Sql("SELECT LOCATION_STATUS || '|' || IFNULL(UPDATE_BY, '') || '|' || (UPDATE_DATE IS NOT NULL AND MQ_LINE_START_DATE IS NOT NULL) FROM PROD_MONITOR WHERE ID_NO = :ID", strID)
     End Function
+
+    Public ReadOnly Property LogFile As String = g_strConfigFile.Replace(".config", ".log")
 End Module

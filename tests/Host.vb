@@ -7,7 +7,7 @@ Module Host
     ' Runs main; body runs once the screen is shown, then F4 ends the program. Message boxes are
     ' closed as they open.
     Public Sub RunMain(Optional ByVal body As Action = Nothing)
-        Dim failure As Exception = If(body Is Nothing, Nothing, New Exception("The main screen never opened. " & If(File.Exists(LogFile), File.ReadAllText(LogFile), "")))
+        Dim failure As Exception = If(body Is Nothing, Nothing, New Exception("The main screen never opened."))
         Dim handler As EventHandler = Nothing
         handler = Sub()
                       If g_frmBCReader IsNot Nothing AndAlso g_frmBCReader.Visible Then

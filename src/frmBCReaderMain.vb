@@ -124,6 +124,7 @@ Public Class frmBCReaderMain
                         lblLastIDNO.Text = strIDNO
                     Else
                         MsgBox("BCREADER_E_004")
+                        CurrentStep = ACTION.SAVE_RESULT
                     End If
 
 

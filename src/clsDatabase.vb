@@ -71,9 +71,9 @@ Public Class clsDatabase
     ''' tables, which pfGetRowCount reports as zero.
     ''' </summary>
     Public Function pfQuery(ByVal strSql As String, ByVal arrParams As ArrayList) As DataSet
-        Dim cmd As OracleCommand
-        Dim da As OracleDataAdapter
-        Dim cb As OracleCommandBuilder
+        Dim cmd As OracleCommand = Nothing
+        Dim da As OracleDataAdapter = Nothing
+        Dim cb As OracleCommandBuilder = Nothing
 
         Dim ds As New DataSet
         Dim i As Integer
@@ -106,6 +106,10 @@ Public Class clsDatabase
 
         Catch ex As OracleException
             Call psSetFatalError(ex)
+        Finally
+            If cb IsNot Nothing Then cb.Dispose()
+            If da IsNot Nothing Then da.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
         End Try
 
         Return ds
@@ -170,7 +174,7 @@ Public Class clsDatabase
     ''' the caller must check the result.
     ''' </summary>
     Public Function pfExecute(ByVal strSql As String, ByVal arrParams As ArrayList) As String
-        Dim cmd As OracleCommand
+        Dim cmd As OracleCommand = Nothing
         Dim i As Integer
         Dim errMsg As String
 
@@ -196,6 +200,8 @@ Public Class clsDatabase
             errMsg = ""
         Catch ex As OracleException
             errMsg = ex.Message
+        Finally
+            If cmd IsNot Nothing Then cmd.Dispose()
         End Try
 
         Return errMsg

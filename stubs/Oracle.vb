@@ -89,6 +89,7 @@ Namespace Devart.Data.Oracle
     Public Class OracleCommand
         Private ReadOnly m_strSql As String
         Private ReadOnly m_con As OracleConnection
+        Private m_cmd As SqliteCommand
         Public Property CommandType As CommandType
         Public Property PassParametersByName As Boolean
         Public ReadOnly Property Parameters As New List(Of OracleParameter)
@@ -100,12 +101,16 @@ Namespace Devart.Data.Oracle
 
         ' SQLite binds :NAME placeholders by name; Oracle's SYSDATE becomes the database's local time.
         Friend Function ToSqlite() As SqliteCommand
-            Dim cmd As New SqliteCommand(Regex.Replace(m_strSql, "\bSYSDATE\b", "datetime('now','localtime')", RegexOptions.IgnoreCase), m_con.Con)
+            m_cmd = New SqliteCommand(Regex.Replace(m_strSql, "\bSYSDATE\b", "datetime('now','localtime')", RegexOptions.IgnoreCase), m_con.Con)
             For Each param As OracleParameter In Parameters
-                cmd.Parameters.AddWithValue(param.Name, param.Value)
+                m_cmd.Parameters.AddWithValue(param.Name, param.Value)
             Next
-            Return cmd
+            Return m_cmd
         End Function
+
+        Public Sub Dispose()
+            If m_cmd IsNot Nothing Then m_cmd.Dispose()
+        End Sub
 
         Public Function ExecuteNonQuery() As Integer
             Dim nRows As Integer
@@ -126,6 +131,10 @@ Namespace Devart.Data.Oracle
             OracleException.Run(Sub() nRows = Adapter.Fill(ds))
             Return nRows
         End Function
+
+        Public Sub Dispose()
+            Adapter.Dispose()
+        End Sub
     End Class
 
     Public Class OracleCommandBuilder
@@ -133,6 +142,10 @@ Namespace Devart.Data.Oracle
 
         Public Sub New(ByVal adapter As OracleDataAdapter)
             m_builder = New SqliteCommandBuilder(adapter.Adapter)
+        End Sub
+
+        Public Sub Dispose()
+            m_builder.Dispose()
         End Sub
     End Class
 End Namespace

@@ -31,10 +31,10 @@ Public Class clsDatabase
     ''' </summary>
     Public Sub open()
         Try
-            Dim m_strConnectionString As String
+            Dim strConnectionString As String
 
-            m_strConnectionString = g_clsCom.pfGetConfig("DBConnectionString")
-            m_con = New OracleConnection(m_strConnectionString)
+            strConnectionString = g_clsCom.pfGetConfig("DBConnectionString")
+            m_con = New OracleConnection(strConnectionString)
             m_con.Open()
         Catch ex As OracleException
             Call psSetFatalError(ex)

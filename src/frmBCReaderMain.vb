@@ -46,11 +46,11 @@ Public Class frmBCReaderMain
         End Select
 
     End Sub
-    Private Sub frmRFIDReaderMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBCReaderMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '隐藏 taskbar  
-        Dim lClassName As String = New String("HHTaskBar".ToCharArray)
-        Dim hwndHhTaskbar As Integer = clsCommon.FindWindow(lClassName, Nothing)
+        Dim strClassName As String = New String("HHTaskBar".ToCharArray)
+        Dim hwndHhTaskbar As Integer = clsCommon.FindWindow(strClassName, Nothing)
 
         clsCommon.EnableWindow(hwndHhTaskbar, False)
         ' A value of 0 hides the device taskbar window.

@@ -56,7 +56,7 @@ Public Class frmBCReaderMain
         ' A value of 0 hides the device taskbar window.
         clsCommon.ShowWindow(hwndHhTaskbar, 0)
 
-        lblCurrentDate.Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss", DateTimeFormatInfo.InvariantInfo)
+        lblCurrentDate.Text = Date.Now.ToString(DATETIME_FORMAT, DateTimeFormatInfo.InvariantInfo)
         lblLastIDNO.Text = EMPTYLBL
 
         cmbScanner.Visible = False
@@ -81,7 +81,7 @@ Public Class frmBCReaderMain
     End Sub
 
     Private Sub tmrSysDate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSysDate.Tick
-        lblCurrentDate.Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss", DateTimeFormatInfo.InvariantInfo)
+        lblCurrentDate.Text = Date.Now.ToString(DATETIME_FORMAT, DateTimeFormatInfo.InvariantInfo)
 
     End Sub
 
@@ -184,7 +184,7 @@ Public Class frmBCReaderMain
 
             ' No row comes back when the item has no PROD_MONITOR row or the station has no rule
             ' for its status.
-            dr = g_clsDb.pfQueryOneRow("SELECT nextstate from PM_FSM_RULES WHERE SCANNER_ID=:STATION_NO and CURRENTSTATE = (SELECT location_status FROM PROD_MONITOR WHERE ID_NO=:ID_NO)", arrParam)
+            dr = g_clsDb.pfQueryOneRow(GET_NEXTSTATE_FROM_PROD_MONITOR, arrParam)
 
             If Not IsNothing(dr) Then
 
@@ -195,7 +195,7 @@ Public Class frmBCReaderMain
                 arrParam.Add(g_clsDb.pfSetParam("STATION_NO", Devart.Data.Oracle.OracleDbType.VarChar, g_strScannerID))
                 arrParam.Add(g_clsDb.pfSetParam("ID_NO", Devart.Data.Oracle.OracleDbType.VarChar, strIDNO))
 
-                ds = g_clsDb.pfQuery("UPDATE PROD_MONITOR SET LOCATION_STATUS = :LOCATION_STATUS, MQ_LINE_START_DATE = SYSDATE, UPDATE_DATE = SYSDATE, UPDATE_BY = :STATION_NO WHERE ID_NO = :ID_NO", arrParam)
+                ds = g_clsDb.pfQuery(UPDATE_PROD_MONITOR, arrParam)
 
             End If
 

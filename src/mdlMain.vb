@@ -14,7 +14,7 @@ Module mdlMain
     ''' </summary>
     Public rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("CASIOREADER.ResourceEN", GetType(clsCommon).Assembly)
     ''' <summary>
-    ''' psSetConfig writes to this path, so it must match the file main reads.
+    ''' main reads the settings from this path, and psSetConfig writes them back to it.
     ''' </summary>
     Public g_strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.Location)
     Public g_appSettings As System.Collections.Specialized.NameValueCollection = New System.Collections.Specialized.NameValueCollection
@@ -35,13 +35,12 @@ Module mdlMain
     Public Sub main()
         Dim doc As XmlDocument = New XmlDocument
         ' Open the Configuration File
-        Dim strConfigFile As String = String.Format("{0}.config", System.Reflection.Assembly.GetExecutingAssembly.Location)
         Try
-            If File.Exists(strConfigFile) = False Then
+            If File.Exists(g_strConfigFile) = False Then
                 Throw New Exception(rm.GetString("BCREADER_E_001")) ' Config file is missing!
             End If
 
-            doc.Load(strConfigFile)
+            doc.Load(g_strConfigFile)
 
             For Each xn As XmlNode In doc.SelectNodes("/configuration/appSettings/add")
                 g_appSettings.Add(xn.Attributes("key").Value, xn.Attributes("value").Value)

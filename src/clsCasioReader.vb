@@ -89,7 +89,6 @@ Public Class clsCasioReader
 
         nLen = 0
 
-        nRet = 4
         Try
             ' Every nonzero return gives an empty string, so callers cannot tell a timeout from
             ' any other failure.

@@ -15,7 +15,7 @@ Public Class clsCommon
     End Function
 
     <System.Runtime.InteropServices.DllImport("coredll.dll", EntryPoint:="EnableWindow", ExactSpelling:=True, CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function EnableWindow(ByVal hwnd As Integer, ByVal bEnable As [Boolean]) As Integer
+    Public Shared Function EnableWindow(ByVal hwnd As Integer, ByVal bEnable As Boolean) As Integer
     End Function
 
     ''' <summary>
@@ -81,8 +81,7 @@ Public Class clsCommon
     ''' </summary>
     Public Sub psAppExit()
         Dim hwnd As Integer
-        Dim class_name As New _
-        String("HHTaskBar".ToCharArray())
+        Dim class_name As String = "HHTaskBar"
         Dim window_name As String = Nothing
 
         ' Find the window.

@@ -100,7 +100,6 @@ Public Class clsDatabase
 
             da = New OracleDataAdapter(cmd)
             cb = New OracleCommandBuilder(da)
-            ds = New DataSet
 
             da.Fill(ds)
 
@@ -119,7 +118,7 @@ Public Class clsDatabase
     ''' Returns Nothing when the query finds no row or fails.
     ''' </summary>
     Public Function pfQueryOneRow(ByVal strSql As String, ByVal arrParams As ArrayList) As DataRow
-        Dim ds As New DataSet
+        Dim ds As DataSet
         Dim dr As DataRow = Nothing
 
         ds = pfQuery(strSql, arrParams)

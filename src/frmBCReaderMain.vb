@@ -49,7 +49,7 @@ Public Class frmBCReaderMain
     Private Sub frmBCReaderMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '隐藏 taskbar  
-        Dim strClassName As String = New String("HHTaskBar".ToCharArray)
+        Dim strClassName As String = "HHTaskBar"
         Dim hwndHhTaskbar As Integer = clsCommon.FindWindow(strClassName, Nothing)
 
         clsCommon.EnableWindow(hwndHhTaskbar, False)
@@ -174,7 +174,6 @@ Public Class frmBCReaderMain
     ''' </summary>
     Private Function mfUpdateProdMon() As Boolean
         Dim dr As DataRow
-        Dim ds As DataSet
 
         Try
             ' --- Declare param here ---
@@ -195,7 +194,7 @@ Public Class frmBCReaderMain
                 arrParam.Add(g_clsDb.pfSetParam("STATION_NO", Devart.Data.Oracle.OracleDbType.VarChar, g_strScannerID))
                 arrParam.Add(g_clsDb.pfSetParam("ID_NO", Devart.Data.Oracle.OracleDbType.VarChar, strIDNO))
 
-                ds = g_clsDb.pfQuery(UPDATE_PROD_MONITOR, arrParam)
+                g_clsDb.pfQuery(UPDATE_PROD_MONITOR, arrParam)
 
             End If
 
